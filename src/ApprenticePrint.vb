@@ -460,7 +460,8 @@ Public Class ApprenticePrint
                 ' The first file's first page sets the initial page size. Margins are 12 left, 12
                 ' right, 6 top and 12 bottom.
                 doc = New iTextSharp.text.Document(reader.GetPageSizeWithRotation(1), 12, 12, 6, 12)
-                writer = PdfWriter.GetInstance(doc, New FileStream(outputPath, FileMode.Create))
+                Dim output As New FileStream(outputPath, FileMode.Create)
+                writer = PdfWriter.GetInstance(doc, output)
                 With doc
                     .AddAuthor("Eldevo Publish Tool")
                     .AddCreationDate()
@@ -525,6 +526,8 @@ Public Class ApprenticePrint
 
                 Try
                     doc.Close()
+                    ' The writer leaves its stream open, so the output stays locked until it is closed.
+                    output.Close()
                     ' result becomes True only after Close succeeds. Any earlier exception is
                     ' dropped and leaves it False.
                     result = True
