@@ -28,6 +28,7 @@ Public Class frmBatch
     ''' <remarks></remarks>
     Sub New()
         InitializeComponent()
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf MyResolveEventHandler
         ' Command() returns "" with no arguments, and in VB "" equals Nothing, so that case takes
         ' the Else branch. With arguments, at least nine ";"-separated fields are needed for
         ' ApprenticePrint.
