@@ -48,7 +48,7 @@ Public Class ApprenticeServerDrawingDocument
     Friend Sub New(ByVal fileName As String)
         FullFileName = fileName
         For Each line As String In File.ReadAllLines(fileName)
-            Sheets.Add(New Sheet With {.Orientation = [Enum].Parse(GetType(PageOrientationTypeEnum), "k" & line.Trim() & "PageOrientation", True)})
+            Sheets.List.Add(New Sheet With {.Orientation = [Enum].Parse(GetType(PageOrientationTypeEnum), "k" & line.Trim() & "PageOrientation", True)})
         Next
         PrintManager = New ApprenticeDrawingPrintManager(Me)
     End Sub
@@ -60,11 +60,18 @@ End Class
 
 ''' <summary>The sheets of a drawing, numbered from 1.</summary>
 Public Class Sheets
-    Inherits Collections.ObjectModel.Collection(Of Sheet)
 
-    Default Public Shadows ReadOnly Property Item(ByVal Index As Integer) As Sheet
+    Friend ReadOnly List As New List(Of Sheet)
+
+    Public ReadOnly Property Count As Integer
         Get
-            Return MyBase.Item(Index - 1)
+            Return List.Count
+        End Get
+    End Property
+
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As Sheet
+        Get
+            Return List(Index - 1)
         End Get
     End Property
 
