@@ -41,8 +41,8 @@ Public Class ApprenticePrint
         Catch ex As Exception
         End Try
 
-        ' Keeps the trailing backslash because DeletePDFfiles compares against this exact string
-        ' to spare master drawing files.
+        ' Keeps the trailing backslash because DeletePDFfiles spares the files whose path starts
+        ' with this exact string: the master drawing files.
         oAmap = Path.GetDirectoryName(oList) & "\Masterdrawing\"
 
         strMerge = oMerge
@@ -362,7 +362,7 @@ Public Class ApprenticePrint
         For Each myfile As String In pdfList
             ' Files inside the Masterdrawing folder are left in place. Only printed sheets are
             ' deleted after merging.
-            If Not (Path.GetDirectoryName(myfile) & "\") = oAmap Then
+            If Not myfile.StartsWith(oAmap) Then
                 Try
                     File.Delete(myfile)
                 Catch ex As Exception

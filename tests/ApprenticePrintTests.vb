@@ -59,6 +59,7 @@ Public Class ApprenticePrintTests
         Dim log = job.Run(merge:=True, masterDrawings:=True)
         Assert.Equal({"1. JOBASSY", "2. FRAME", "3. BASE"}, BatchJob.Pdf(job.Item("PDF/Job.pdf")).Bookmarks)
         Assert.Contains("Masterdrawing inserted:  (1)", log)
+        Assert.True(File.Exists(job.Item("A/Masterdrawing/JobAssy.pdf")))
     End Sub
 
     <Fact>
