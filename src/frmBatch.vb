@@ -246,6 +246,9 @@ Public Class frmBatch
         If ListBox1.SelectedIndex <> -1 Then
             Dim strCat As String = txtCategory.Text
             strCat = strCat.Replace(" ", "")
+            ' As with Add, a name that another category already has is refused, so that category
+            ' keeps its steps.
+            If strCat <> ListBox1.SelectedItem.ToString AndAlso ListBox1.Items.Contains(strCat) Then Exit Sub
 
             ' Works on the document in memory, not a fresh load from disk. The new element only
             ' takes over the old inner XML.

@@ -153,6 +153,12 @@ Public Class frmBatchTests
         Assert.Equal({"Filter=1", "Subfolder=Tables", "Export=CSV", "Prefix=C-", "Masterdwg=False", "Partslist="}, Steps("Bigtable"))
         Assert.Equal({"Plates", "Book", "Parts", "Sheets", "Bigtable"}, Categories())
         Assert.Equal({"Plates", "Book", "Parts", "Sheets", "Bigtable"}, form.ListBox1.Items.Cast(Of String))
+
+        ' The name of another category is refused, and that category keeps its steps.
+        form.txtCategory.Text = "Plates"
+        form.btnRename.PerformClick()
+        Assert.Equal({"Filter=7", "Subfolder=Plates", "Export=DXF", "Prefix=P-", "Masterdwg=False", "Partslist="}, Steps("Plates"))
+        Assert.Equal({"Plates", "Book", "Parts", "Sheets", "Bigtable"}, Categories())
     End Sub
 
     <Fact>
