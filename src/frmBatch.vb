@@ -105,6 +105,7 @@ Public Class frmBatch
                 ' AssemblyFolder stays Nothing when the key is absent. MyResolveEventHandler then
                 ' only finds assemblies in the user Lib folder.
                 AssemblyFolder = regKeyApp.GetValue("AssemblyPath")
+                regKeyApp.Close()
             End If
 
             ' License
@@ -463,22 +464,22 @@ Public Class frmBatch
         countWc = 7
 
         Try
-            Dim sr As New StreamReader(loc & "\Eldevo\Workcenters.csv")
-            While (Not sr.EndOfStream)
-                Dim lijn As String()
-                lijn = sr.ReadLine.Split(";")
+            Using sr As New StreamReader(loc & "\Eldevo\Workcenters.csv")
+                While (Not sr.EndOfStream)
+                    Dim lijn As String()
+                    lijn = sr.ReadLine.Split(";")
 
-                If lijn(0).StartsWith("{OR}") Then
-                    ' A leading "{OR}" is cut off, so "{OR}Laser" is added under the key "Laser".
-                    aNummer.Add(lijn(0).Substring(4), countWc)
-                Else
-                    ' Dictionary.Add throws on a duplicate key. The empty Catch then stops
-                    ' reading, so only the rows before the duplicate appear.
-                    aNummer.Add(lijn(0), countWc)
-                End If
-                countWc = countWc + 1
-            End While
-            sr.Close()
+                    If lijn(0).StartsWith("{OR}") Then
+                        ' A leading "{OR}" is cut off, so "{OR}Laser" is added under the key "Laser".
+                        aNummer.Add(lijn(0).Substring(4), countWc)
+                    Else
+                        ' Dictionary.Add throws on a duplicate key. The empty Catch then stops
+                        ' reading, so only the rows before the duplicate appear.
+                        aNummer.Add(lijn(0), countWc)
+                    End If
+                    countWc = countWc + 1
+                End While
+            End Using
         Catch ex As Exception
 
         End Try
