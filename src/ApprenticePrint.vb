@@ -90,11 +90,12 @@ Public Class ApprenticePrint
                 If PDFiles.Length > 1 Then
                     CreateLogFile("        Start merging!  (" & PDFiles.Length & " files)  <" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)
 
+                    ' The printed sheets are deleted only once they stand in the merged PDF.
                     If MergePdfFiles(PDFiles, outputPath2) Then 'Hoofddruk
+                        DeletePDFfiles()
                     Else
                         CreateLogFile("        Merging failed!  ", LogAblauf)
                     End If
-                    DeletePDFfiles()
                 Else
                     MovePDFfiles(Path.GetDirectoryName(outputPath2), True)
                     CreateLogFile("        PDF-file moved!  (" & PDFiles.Length & " files)  <" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)

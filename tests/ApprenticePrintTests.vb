@@ -85,7 +85,8 @@ Public Class ApprenticePrintTests
         Dim log = job.Run(merge:=True, masterDrawings:=False)
 
         Assert.Equal({"-----> Failed exported en merged! [" & job.Folder & "\PDF\Job.pdf]", "Merging failed!"}, log.Skip(2))
-        Assert.Empty(Directory.GetFiles(job.Item("printer")))
+        ' The printed sheets are kept, as no merged PDF holds them.
+        Assert.Equal({"Base.pdf", "Frame.pdf"}, Directory.GetFiles(job.Item("printer")).Select(AddressOf Path.GetFileName).OrderBy(Function(f) f))
     End Sub
 
 End Class
