@@ -346,14 +346,16 @@ Public Class ApprenticePrint
 
     ''' <summary>
     ''' Waits in half-second steps until PDFpath holds at least CountDrawings PDFs, and returns True
-    ''' only after that. Older PDFs in the folder count toward the total.
+    ''' only after that. Older PDFs in the folder count toward the total. oQty counts the waits so
+    ''' far: after 120 of them (one minute) it returns False.
     ''' </summary>
     Public Function DetectPrinterStatus(ByVal oQty As Integer) As Boolean
         Dim di As New IO.DirectoryInfo(PDFpath)
         Dim aryFi As IO.FileInfo() = di.GetFiles("*.pdf", SearchOption.TopDirectoryOnly)
         If aryFi.Length < CountDrawings Then
+            If oQty = 120 Then Return False
             Threading.Thread.Sleep(500)
-            DetectPrinterStatus(oQty)
+            Return DetectPrinterStatus(oQty + 1)
         End If
         Return True
 
@@ -378,10 +380,12 @@ Public Class ApprenticePrint
             NewPath = oPath & "\" & Path.GetFileName(myfile)
             ' With oRename every file targets outputPath2. This serves the single-file case.
             If oRename Then NewPath = outputPath2
-            ' Waits with no time limit until the file opens exclusively, so a file that never
-            ' appears or never unlocks blocks here.
-            While Not IsFileInUse(myfile)
+            ' Waits at most eight one-second retries, as AreFilesInUse does, until the file opens
+            ' exclusively. A file that never appears or never unlocks then fails to move.
+            Dim i As Integer = 0
+            While Not IsFileInUse(myfile) AndAlso i < 8
                 Threading.Thread.Sleep(1000)
+                i = i + 1
             End While
             Try
                 My.Computer.FileSystem.MoveFile(myfile, NewPath)

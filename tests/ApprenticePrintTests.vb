@@ -89,4 +89,17 @@ Public Class ApprenticePrintTests
         Assert.Equal({"Base.pdf", "Frame.pdf"}, Directory.GetFiles(job.Item("printer")).Select(AddressOf Path.GetFileName).OrderBy(Function(f) f))
     End Sub
 
+    <Fact>
+    Sub StopsWaitingForThePrinterAfterAMinute()
+        Dim job As New BatchJob
+        ' A drawing listed twice is printed to the same file, so one PDF of the two never comes.
+        Dim frame = job.Drawing("Frame", "Portrait")
+        job.List(frame, frame)
+
+        Dim log = job.Run(merge:=True, masterDrawings:=False)
+
+        Assert.Equal("Start merging!  (2 files)", log(0))
+        Assert.Equal({"1. FRAME", "2. FRAME"}, BatchJob.Pdf(job.Item("PDF/Job.pdf")).Bookmarks)
+    End Sub
+
 End Class

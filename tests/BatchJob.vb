@@ -39,7 +39,9 @@ Friend Class BatchJob
         start.EnvironmentVariables("PDF_PRINTER_FOLDER") = Item("printer")
         start.EnvironmentVariables("MONO_IOMAP") = "all"
         Using program = Process.Start(start)
-            Assert.True(program.WaitForExit(60000), "the batch did not end")
+            Dim ended = program.WaitForExit(120000)
+            If Not ended Then program.Kill()
+            Assert.True(ended, "the batch did not end")
             Assert.Equal(0, program.ExitCode)
         End Using
         Return File.ReadAllText(Item("log.txt")).Split({vbCrLf}, StringSplitOptions.None).
