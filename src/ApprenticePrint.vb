@@ -34,11 +34,12 @@ Public Class ApprenticePrint
         grpDrawings.Text = "[ " & outputPath & " ]"
         Timer1 = TimerStartZenvelin
 
-        ' If reading the list fails, the exception is dropped and the list keeps whatever lines
-        ' were read before the failure.
+        ' If reading the list fails, the failure is logged and the list keeps whatever lines were
+        ' read before it.
         Try
             ImportDrawings(oList)
         Catch ex As Exception
+            CreateLogFile("      List not read: " & oList & "  " & ex.Message, oLog)
         End Try
 
         ' Keeps the trailing backslash because DeletePDFfiles spares the files whose path starts
@@ -173,19 +174,20 @@ Public Class ApprenticePrint
     Public Sub ImportDrawings(ByVal DWGlist As String)
         ListBox1.Items.Clear()
 
-        Dim objReader As New System.IO.StreamReader(DWGlist)
-        Dim strLine As String = Nothing
-        Dim PText As String
-        HoofdAssy = Nothing
-        Do While objReader.Peek() <> -1
-            strLine = objReader.ReadLine()
-            If strLine.StartsWith("---START") Then
-                If strLine.StartsWith("---START1") Then HoofdAssy = strLine
-            Else
-                PText = strLine
-                ListBox1.Items.Add(PText)
-            End If
-        Loop
+        Using objReader As New System.IO.StreamReader(DWGlist)
+            Dim strLine As String = Nothing
+            Dim PText As String
+            HoofdAssy = Nothing
+            Do While objReader.Peek() <> -1
+                strLine = objReader.ReadLine()
+                If strLine.StartsWith("---START") Then
+                    If strLine.StartsWith("---START1") Then HoofdAssy = strLine
+                Else
+                    PText = strLine
+                    ListBox1.Items.Add(PText)
+                End If
+            Loop
+        End Using
 
     End Sub
 
@@ -449,6 +451,7 @@ Public Class ApprenticePrint
         Dim cb As PdfContentByte = Nothing
         Dim page As PdfImportedPage = Nothing
         Dim rotation As Integer = 0
+        Dim output As FileStream = Nothing
 
         Dim codiFont As iTextSharp.text.Font = FontFactory.GetFont(FontFactory.HELVETICA, 8, iTextSharp.text.Font.NORMAL, BaseColor.WHITE)
 
@@ -465,7 +468,7 @@ Public Class ApprenticePrint
                 ' The first file's first page sets the initial page size. Margins are 12 left, 12
                 ' right, 6 top and 12 bottom.
                 doc = New iTextSharp.text.Document(reader.GetPageSizeWithRotation(1), 12, 12, 6, 12)
-                Dim output As New FileStream(outputPath, FileMode.Create)
+                output = New FileStream(outputPath, FileMode.Create)
                 writer = PdfWriter.GetInstance(doc, output)
                 With doc
                     .AddAuthor("Eldevo Publish Tool")
@@ -540,11 +543,12 @@ Public Class ApprenticePrint
                     CreateLogFile("         Closing PDF failed!", LogAblauf)
                 End Try
             Catch ex As Exception
+                ' A failure while pages are added leaves the output half written: it is released.
+                If output IsNot Nothing Then output.Close()
             End Try
 
-            ' Logs success when the output file exists and opens exclusively, independent of
-            ' result.
-            If IsFileInUse(outputPath) Then
+            ' Logs success when the merge succeeded and the output file opens exclusively.
+            If result AndAlso IsFileInUse(outputPath) Then
                 CreateLogFile("    -----> PDF-files exported en merged! [" & outputPath & "]  <" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)
             Else
                 CreateLogFile("    -----> Failed exported en merged! [" & outputPath & "]", LogAblauf)
