@@ -382,13 +382,9 @@ Public Class ApprenticePrint
             NewPath = oPath & "\" & Path.GetFileName(myfile)
             ' With oRename every file targets outputPath2. This serves the single-file case.
             If oRename Then NewPath = outputPath2
-            ' Waits at most eight one-second retries, as AreFilesInUse does, until the file opens
-            ' exclusively. A file that never appears or never unlocks then fails to move.
-            Dim i As Integer = 0
-            While Not IsFileInUse(myfile) AndAlso i < 8
-                Threading.Thread.Sleep(1000)
-                i = i + 1
-            End While
+            ' Waits at most eight one-second retries until the file opens exclusively. A file that
+            ' never appears or never unlocks is logged, then fails to move.
+            AreFilesInUse({myfile})
             Try
                 My.Computer.FileSystem.MoveFile(myfile, NewPath)
             Catch ex As Exception
