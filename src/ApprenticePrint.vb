@@ -239,7 +239,7 @@ Public Class ApprenticePrint
         Dim codiFont As iTextSharp.text.Font = FontFactory.GetFont(FontFactory.HELVETICA, 8, iTextSharp.text.Font.NORMAL, BaseColor.WHITE)
 
         lengte = pdfFiles.Length
-        AreFilesInUse(pdfFiles)
+        AreFilesFree(pdfFiles)
         Try
 
 
@@ -305,13 +305,13 @@ Public Class ApprenticePrint
     ''' Returns True once every file opens exclusively. For each file it waits at most eight
     ''' one-second retries, then logs and returns False without checking the remaining files.
     ''' </summary>
-    Public Function AreFilesInUse(ByVal pdfFiles() As [String]) As Boolean
+    Public Function AreFilesFree(ByVal pdfFiles() As [String]) As Boolean
         Dim result As Boolean
         Dim i As Integer
 
         For Each pdfFile As [String] In pdfFiles
             i = 0
-            While Not IsFileInUse(pdfFile)
+            While Not IsFileFree(pdfFile)
                 Threading.Thread.Sleep(1000)
                 i = i + 1
 
@@ -328,10 +328,10 @@ Public Class ApprenticePrint
     End Function
 
     ''' <summary>
-    ''' Returns True when the file can be opened for reading with no sharing, so True means the file
-    ''' is free. It returns False for a locked or missing file.
+    ''' Returns True when the file can be opened for reading with no sharing. It returns False for
+    ''' a locked or missing file.
     ''' </summary>
-    Public Function IsFileInUse(ByVal FileName As String) As Boolean
+    Public Function IsFileFree(ByVal FileName As String) As Boolean
         Dim result As Boolean
         Dim F As IO.FileStream
         Try
@@ -384,7 +384,7 @@ Public Class ApprenticePrint
             If oRename Then NewPath = outputPath2
             ' Waits at most eight one-second retries until the file opens exclusively. A file that
             ' never appears or never unlocks is logged, then fails to move.
-            AreFilesInUse({myfile})
+            AreFilesFree({myfile})
             Try
                 My.Computer.FileSystem.MoveFile(myfile, NewPath)
             Catch ex As Exception
@@ -454,7 +454,7 @@ Public Class ApprenticePrint
         lengte = pdfFiles.Length
         ' Merging starts only when all inputs are free. Otherwise no output is written and False
         ' is returned.
-        If AreFilesInUse(pdfFiles) Then
+        If AreFilesFree(pdfFiles) Then
             Try
 
 
@@ -544,7 +544,7 @@ Public Class ApprenticePrint
             End Try
 
             ' Logs success when the merge succeeded and the output file opens exclusively.
-            If result AndAlso IsFileInUse(outputPath) Then
+            If result AndAlso IsFileFree(outputPath) Then
                 CreateLogFile("    -----> PDF-files exported en merged! [" & outputPath & "]  <" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)
             Else
                 CreateLogFile("    -----> Failed exported en merged! [" & outputPath & "]", LogAblauf)
