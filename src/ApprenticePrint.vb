@@ -18,7 +18,7 @@ Public Class ApprenticePrint
     Dim HoofdPDF As String = Nothing
     Dim CountDrawings As Integer
     Dim LogAblauf As String = Nothing
-    Dim Timer1 As DateTime
+    Dim TimerStart As DateTime
 
     Public Sub New(ByVal oList As String, ByVal oPrinter As String, ByVal oPath As String, ByVal outputPath As String, ByVal oMerge As String, ByVal PDFname As String, ByVal oMasterdwg As String, ByVal oLog As String, ByVal TimerStartZenvelin As DateTime)
 
@@ -32,7 +32,7 @@ Public Class ApprenticePrint
         PDFpath = oPath
         Me.Text = oPrinter
         grpDrawings.Text = "[ " & outputPath & " ]"
-        Timer1 = TimerStartZenvelin
+        TimerStart = TimerStartZenvelin
 
         ' If reading the list fails, the failure is logged and the list keeps whatever lines were
         ' read before it.
@@ -63,7 +63,7 @@ Public Class ApprenticePrint
         ' first failed delete ends the loop, and that file is the one logged.
         If dirX.EnumerateFiles.Any Then
             Dim myFile As String = Nothing
-            CreateLogFile("      Clean up PDF output folder  <" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)
+            CreateLogFile("      Clean up PDF output folder  <" & Math.Round(DateAndTime.Now.Subtract(TimerStart).TotalSeconds, 2) & ">", LogAblauf)
             Try
                 For Each myFile In Directory.GetFiles(oPath, "*.pdf", SearchOption.TopDirectoryOnly)
                     File.Delete(myFile)
@@ -79,7 +79,7 @@ Public Class ApprenticePrint
 
         If oPrint() Then
             If DetectPrinterStatus(0) Then
-                CreateLogFile("      Printer task is ready!  <" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)
+                CreateLogFile("      Printer task is ready!  <" & Math.Round(DateAndTime.Now.Subtract(TimerStart).TotalSeconds, 2) & ">", LogAblauf)
                 FindPDFfiles()
             End If
             ' strMerge and strMasterdwg are strings converted to Boolean, so they must hold "True"
@@ -89,7 +89,7 @@ Public Class ApprenticePrint
                 ' Merging needs at least two files. With zero or one file, MovePDFfiles moves and
                 ' renames the single file to outputPath2, and does nothing when there are none.
                 If PDFiles.Length > 1 Then
-                    CreateLogFile("        Start merging!  (" & PDFiles.Length & " files)  <" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)
+                    CreateLogFile("        Start merging!  (" & PDFiles.Length & " files)  <" & Math.Round(DateAndTime.Now.Subtract(TimerStart).TotalSeconds, 2) & ">", LogAblauf)
 
                     ' The printed sheets are deleted only once they stand in the merged PDF.
                     If MergePdfFiles(PDFiles, outputPath2) Then 'Hoofddruk
@@ -99,10 +99,10 @@ Public Class ApprenticePrint
                     End If
                 Else
                     MovePDFfiles(Path.GetDirectoryName(outputPath2), True)
-                    CreateLogFile("        PDF-file moved!  (" & PDFiles.Length & " files)  <" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)
+                    CreateLogFile("        PDF-file moved!  (" & PDFiles.Length & " files)  <" & Math.Round(DateAndTime.Now.Subtract(TimerStart).TotalSeconds, 2) & ">", LogAblauf)
                 End If
             Else
-                CreateLogFile("        Start moving!  <" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)
+                CreateLogFile("        Start moving!  <" & Math.Round(DateAndTime.Now.Subtract(TimerStart).TotalSeconds, 2) & ">", LogAblauf)
                 MovePDFfiles(Path.GetDirectoryName(outputPath2), False)
             End If
             Me.Close()
@@ -216,7 +216,7 @@ Public Class ApprenticePrint
                     ' them, ahead of all printed sheets.
                     pdfList.Insert(k, oAmap & Path.GetFileNameWithoutExtension(diar2(k).FullName) & ".pdf")
                 Next
-                CreateLogFile("      Masterdrawing inserted:  (" & diar2.Length & ")  <" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)
+                CreateLogFile("      Masterdrawing inserted:  (" & diar2.Length & ")  <" & Math.Round(DateAndTime.Now.Subtract(TimerStart).TotalSeconds, 2) & ">", LogAblauf)
             End If
         End If
 
@@ -316,7 +316,7 @@ Public Class ApprenticePrint
                 i = i + 1
 
                 If (i = 8) Then
-                    CreateLogFile("        File in use (8+ sec.) :" & pdfFile & " " & " " & "<" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)
+                    CreateLogFile("        File in use (8+ sec.) :" & pdfFile & " " & " " & "<" & Math.Round(DateAndTime.Now.Subtract(TimerStart).TotalSeconds, 2) & ">", LogAblauf)
                     Exit While
                 End If
             End While
@@ -419,17 +419,17 @@ Public Class ApprenticePrint
 
     End Function
 
-    Public Sub CreateLogFile(ByVal intLogStart As String, ByVal strLogFile As String)
+    Public Sub CreateLogFile(ByVal strLogText As String, ByVal strLogFile As String)
 
         ' Entries after the first are prefixed with a line break, so the log never ends with a
         ' trailing newline.
         If IO.File.Exists(strLogFile) Then
             Dim fileWriter2 As IO.StreamWriter = New IO.StreamWriter(strLogFile, True)
-            fileWriter2.Write(vbCrLf & intLogStart)
+            fileWriter2.Write(vbCrLf & strLogText)
             fileWriter2.Close()
         Else
             Dim fileWriter As IO.StreamWriter = New IO.StreamWriter(strLogFile, False)
-            fileWriter.Write(intLogStart)
+            fileWriter.Write(strLogText)
             fileWriter.Close()
         End If
 
@@ -485,7 +485,7 @@ Public Class ApprenticePrint
                 While index < lengte
                     Dim i As Integer = 0
                     While i < numberOfPages
-                        CreateLogFile("         Add to merged PDF:  (" & index & ", " & i & ") " & pdfFile & "  <" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)
+                        CreateLogFile("         Add to merged PDF:  (" & index & ", " & i & ") " & pdfFile & "  <" & Math.Round(DateAndTime.Now.Subtract(TimerStart).TotalSeconds, 2) & ">", LogAblauf)
 
                         i = i + 1
                         ' Setting the size before NewPage makes each output page take its source
@@ -545,7 +545,7 @@ Public Class ApprenticePrint
 
             ' Logs success when the merge succeeded and the output file opens exclusively.
             If result AndAlso IsFileFree(outputPath) Then
-                CreateLogFile("    -----> PDF-files exported en merged! [" & outputPath & "]  <" & Math.Round(DateAndTime.Now.Subtract(Timer1).TotalSeconds, 2) & ">", LogAblauf)
+                CreateLogFile("    -----> PDF-files exported en merged! [" & outputPath & "]  <" & Math.Round(DateAndTime.Now.Subtract(TimerStart).TotalSeconds, 2) & ">", LogAblauf)
             Else
                 CreateLogFile("    -----> Failed exported en merged! [" & outputPath & "]", LogAblauf)
             End If
