@@ -212,7 +212,7 @@ Public Class frmBatch
             Dim xmlConfig As System.Xml.XmlNode = MaakConfiguratie(xmlDoc, strCat)
             Dim xmlDocRoot As System.Xml.XmlElement = xmlDoc.DocumentElement
 
-            Dim xmlDirectory = MaakItem(xmlDoc, "Filter", cboFilter.SelectedValue)
+            Dim xmlFilter = MaakItem(xmlDoc, "Filter", cboFilter.SelectedValue)
             Dim xmlSubFolder = MaakItem(xmlDoc, "Subfolder", txtSubfolder.Text)
 
             Dim xmlExport = MaakItem(xmlDoc, "Export", cboExport.SelectedItem)
@@ -223,7 +223,7 @@ Public Class frmBatch
             ' name.
             Dim xmlPartslist = MaakItem(xmlDoc, "Partslist", cboPartsList.SelectedItem & cboPartsList.Tag)
 
-            xmlConfig.AppendChild(xmlDirectory)
+            xmlConfig.AppendChild(xmlFilter)
             xmlConfig.AppendChild(xmlSubFolder)
             xmlConfig.AppendChild(xmlExport)
             xmlConfig.AppendChild(xmlPrefix)
@@ -272,7 +272,7 @@ Public Class frmBatch
             ' reload
             Dim nodeNieuw As System.Xml.XmlNode = xmlDoc.SelectSingleNode("Workflow/" & strCat)
 
-            Dim xmlDirectory = MaakItem(xmlDoc, "Filter", cboFilter.SelectedValue)
+            Dim xmlFilter = MaakItem(xmlDoc, "Filter", cboFilter.SelectedValue)
             Dim xmlSubFolder = MaakItem(xmlDoc, "Subfolder", txtSubfolder.Text)
 
             Dim xmlExport = MaakItem(xmlDoc, "Export", cboExport.SelectedItem)
@@ -280,7 +280,7 @@ Public Class frmBatch
             Dim xmlMasterDWG = MaakItem(xmlDoc, "Masterdwg", chkMasterDWG.Checked.ToString)
             Dim xmlPartslist = MaakItem(xmlDoc, "Partslist", cboPartsList.SelectedItem & cboPartsList.Tag)
 
-            nodeNieuw.AppendChild(xmlDirectory)
+            nodeNieuw.AppendChild(xmlFilter)
             nodeNieuw.AppendChild(xmlSubFolder)
             nodeNieuw.AppendChild(xmlExport)
             nodeNieuw.AppendChild(xmlPrefix)
