@@ -34,8 +34,8 @@ Public Class frmBatch
         ' ApprenticePrint.
         strArg = Command().Split(";")
         If (strArg(0)) <> Nothing Then
-            Dim z = New ApprenticePrint(strArg(0), strArg(1), strArg(2), strArg(3), strArg(4), strArg(5), strArg(6), strArg(7), strArg(8))
-            z.ShowDialog()
+            Dim printJob = New ApprenticePrint(strArg(0), strArg(1), strArg(2), strArg(3), strArg(4), strArg(5), strArg(6), strArg(7), strArg(8))
+            printJob.ShowDialog()
             Me.Close()
         Else
 
@@ -259,11 +259,11 @@ Public Class frmBatch
             newChild.InnerXml = oldChild.InnerXml
             oldChild.ParentNode.ReplaceChild(newChild, oldChild)
 
-            Dim j1 As System.Xml.XmlNodeList = xmlDoc.SelectNodes("Workflow/" & strCat)
+            Dim renamedNodes As System.Xml.XmlNodeList = xmlDoc.SelectNodes("Workflow/" & strCat)
 
             ' The copied steps are cleared and rebuilt from the form below, so Apply saves both
             ' the new name and the current values.
-            For Each nodo As Xml.XmlNode In j1
+            For Each nodo As Xml.XmlNode In renamedNodes
                 If nodo IsNot Nothing Then
                     nodo.RemoveAll()
                 End If
@@ -591,8 +591,8 @@ Public Class frmBatch
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' The parts-list editor receives the batch configuration path.
-        Dim xx = New frmPartslist(mstrBestandsnaam)
-        xx.ShowDialog()
+        Dim partslistEditor = New frmPartslist(mstrBestandsnaam)
+        partslistEditor.ShowDialog()
 
     End Sub
 #End Region
