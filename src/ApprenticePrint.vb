@@ -176,15 +176,13 @@ Public Class ApprenticePrint
 
         Using objReader As New System.IO.StreamReader(DWGlist)
             Dim strLine As String = Nothing
-            Dim PText As String
             HoofdAssy = Nothing
             Do While objReader.Peek() <> -1
                 strLine = objReader.ReadLine()
                 If strLine.StartsWith("---START") Then
                     If strLine.StartsWith("---START1") Then HoofdAssy = strLine
                 Else
-                    PText = strLine
-                    ListBox1.Items.Add(PText)
+                    ListBox1.Items.Add(strLine)
                 End If
             Loop
         End Using
@@ -306,7 +304,6 @@ Public Class ApprenticePrint
     ''' one-second retries, then logs and returns False without checking the remaining files.
     ''' </summary>
     Public Function AreFilesFree(ByVal pdfFiles() As [String]) As Boolean
-        Dim result As Boolean
         Dim i As Integer
 
         For Each pdfFile As [String] In pdfFiles
@@ -323,8 +320,7 @@ Public Class ApprenticePrint
             If (i = 8) Then Return False
         Next
 
-        result = True
-        Return result
+        Return True
     End Function
 
     ''' <summary>
@@ -404,7 +400,7 @@ Public Class ApprenticePrint
         ' Referenced assemblies that fail to load are looked up by simple name in a folder under
         ' CommonApplicationData. Unreferenced names return Nothing so normal resolution failure
         ' continues.
-        Dim libPath As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData).ToString & "\ValreRia\Assemblies\"
+        Dim libPath As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\ValreRia\Assemblies\"
 
         For Each asmName In asmlist
             If asmName.FullName.Substring(0, asmName.FullName.IndexOf(",")) =

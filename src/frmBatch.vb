@@ -47,7 +47,7 @@ Public Class frmBatch
             ' The folder must exist before the Save below, which does not create folders.
             If System.IO.Directory.Exists(oDesignProject.DesignDataPath & "Eldevo") = False Then System.IO.Directory.CreateDirectory(oDesignProject.DesignDataPath & "Eldevo")
 
-            tsLabel.Text = "XML-file: " & oDesignProject.DesignDataPath.ToString
+            tsLabel.Text = "XML-file: " & oDesignProject.DesignDataPath
 
             Dim xmlGebruik = xmlDoc.CreateComment("Publish Tool Batch Configuration. Created on: " & DateTime.Today.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture))
             Dim xmlCurrent As System.XML.XmlNode
